@@ -460,7 +460,7 @@ Public Class BootLoaderWizard
         ' Centres it horizontally on the label. With the label at 375 and width 14, the centre is
         ' 382 inside GB2, and half of XM.Width is subtracted from that.
         XM.Left = Me.Left + GB2.Left + LblPositionForXModem.Left + (Me.Width - ClientSize.Width) \ 2 + LblPositionForXModem.Width \ 2 - XM.Width \ 2
-        XM.UploadFile(FileNameToUpload, XModem.eXModemMode.XMODEM1KG, Me)
+        XM.UploadFile(FileNameToUpload, XModem.eXModemMode.CRC1K, Me)
         XM = Nothing
 
     End Sub

@@ -387,10 +387,6 @@ Public Class Terminal
         AT.WindowMode = AnsiTerminal.eWindowMode.ResizeFont
     End Sub
 
-    Private Sub MIConfiguration_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Config.ShowDialog(Me)
-    End Sub
-
 
     Private Delegate Sub DlgRspTerminal(ByVal Data As String)
 
