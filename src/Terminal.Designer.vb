@@ -57,6 +57,7 @@ Partial Class Terminal
         Me.TimerRx = New System.Windows.Forms.Timer(Me.components)
         Me.SP = New System.IO.Ports.SerialPort(Me.components)
         Me.TmrSplash = New System.Windows.Forms.Timer(Me.components)
+        Me.TmrMonoRx = New System.Windows.Forms.Timer(Me.components)
         Me.AT = New Quabetra.AnsiTerminal()
         Me.MS.SuspendLayout()
         Me.SS.SuspendLayout()
@@ -306,6 +307,10 @@ Partial Class Terminal
         '
         Me.TmrSplash.Interval = 50
         '
+        'TmrMonoRx
+        '
+        Me.TmrMonoRx.Interval = 10
+        '
         'AT
         '
         Me.AT.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(192, Byte), Integer))
@@ -381,6 +386,7 @@ Partial Class Terminal
     Friend WithEvents MIFPGABootloader As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TmrSplash As System.Windows.Forms.Timer
+    Friend WithEvents TmrMonoRx As System.Windows.Forms.Timer
     Friend WithEvents TSDDBDebug As System.Windows.Forms.ToolStripSplitButton
     Friend WithEvents TSDDBReset As ToolStripSplitButton
 End Class

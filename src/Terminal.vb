@@ -49,6 +49,8 @@ Public Class Terminal
 
         'Enabled the Splash Screen Timer
         TmrSplash.Enabled = True
+        ' Mono never raises SP.DataReceived, so there TmrMonoRx hands what SP holds to it.
+        TmrMonoRx.Enabled = Type.GetType("Mono.Runtime") IsNot Nothing
 
         ' Debug command handling
         repigc = InStr(Command, "/debug=")
@@ -549,6 +551,15 @@ Public Class Terminal
         Next i
 
         Invoke(New DlgRspTerminal(AddressOf RspTerminal), DataOut.ToString)
+    End Sub
+
+    Private Sub TmrMonoRx_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TmrMonoRx.Tick
+        Try
+            If SP.IsOpen AndAlso SP.BytesToRead > 0 Then SP_DataReceived(SP, Nothing)
+        Catch ex As IO.IOException
+            ' The port went away. Closed, it is retried on the next key, as in TxData.
+            SP.Close()
+        End Try
     End Sub
 
     Private Sub MIFPGABootloader_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIFPGABootloader.Click
