@@ -41,18 +41,25 @@ Friend Module Ui
     End Function
 
     ''' <summary>
-    ''' Runs Action on the first open form of type T, from a timer, so that it also reaches a
-    ''' modal window that blocks the caller.
+    ''' Runs Action once Condition gives True, from a timer, so that it also reaches a modal
+    ''' window that blocks the caller.
     ''' </summary>
-    Public Sub WhenOpen(Of T As Form)(ByVal Action As Action(Of T))
+    Public Sub WhenTrue(ByVal Condition As Func(Of Boolean), ByVal Action As Action)
         Dim Tmr As New Timer With {.Interval = 20}
         AddHandler Tmr.Tick, Sub()
-                                 Dim F As T = Application.OpenForms.OfType(Of T).FirstOrDefault
-                                 If F Is Nothing OrElse Not F.Visible Then Return
+                                 If Not Condition() Then Return
                                  Tmr.Dispose()
-                                 Action(F)
+                                 Action()
                              End Sub
         Tmr.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Runs Action on the first visible open form of type T, as WhenTrue does.
+    ''' </summary>
+    Public Sub WhenOpen(Of T As Form)(ByVal Action As Action(Of T))
+        Dim Shown As Func(Of T) = Function() Application.OpenForms.OfType(Of T).FirstOrDefault(Function(F) F.Visible)
+        WhenTrue(Function() Shown() IsNot Nothing, Sub() Action(Shown()))
     End Sub
 
     Public Sub Raise(ByVal Target As Control, ByVal Handler As String, ByVal Args As EventArgs)
