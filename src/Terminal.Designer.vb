@@ -203,6 +203,7 @@ Partial Class Terminal
         Me.LblFontSize.Size = New System.Drawing.Size(24, 27)
         Me.LblFontSize.TabIndex = 3
         Me.LblFontSize.Text = "-"
+        Me.LblFontSize.UseCompatibleTextRendering = True
         Me.LblFontSize.Visible = False
         '
         'TmtFontLabel
