@@ -304,7 +304,7 @@ Public Class AnsiTerminal
         End If
         CurX = Math.Min(CurX, NewSize.Width - 1)
         CurY = Math.Min(CurY, NewSize.Height - 1)
-        IsSelected = False
+        iSetSelected(False)
         iResize()
     End Sub
 

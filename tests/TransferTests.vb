@@ -12,11 +12,11 @@ Public Class TransferTests
     End Function
 
     ''' <summary>
-    ''' Uploads Data in Mode to a peer that asks with StartChar; gives the result, the mode label
-    ''' and the peer.
+    ''' Uploads Data in Mode to a peer that asks with StartChar; gives the result, the XModem
+    ''' window and the peer.
     ''' </summary>
     Private Shared Function Upload(ByVal Data() As Byte, ByVal Mode As XModem.eXModemMode, ByVal StartChar As Char,
-                                   ByRef ModeLabel As String, ByRef Peer As BoardPeer) As XModem.eTransferResult
+                                   ByRef Window As XModem, ByRef Peer As BoardPeer) As XModem.eTransferResult
         Dim Result As XModem.eTransferResult = CType(-1, XModem.eTransferResult)
         Dim FileName As String = IO.Path.GetTempFileName
         IO.File.WriteAllBytes(FileName, Data)
@@ -28,10 +28,14 @@ Public Class TransferTests
         Dim BtnOK As Button = CType(XM.Controls.Find("BtnOK", True)(0), Button)
         Ui.WhenTrue(Function() BtnOK.Visible, Sub() BtnOK.PerformClick())
         XM.UploadFile(FileName, Mode, Nothing)
-        ModeLabel = XM.Controls.Find("LblMode", True)(0).Text
+        Window = XM
         Peer = P
         IO.File.Delete(FileName)
         Return Result
+    End Function
+
+    Private Shared Function LabelText(ByVal XM As XModem, ByVal Name As String) As String
+        Return XM.Controls.Find(Name, True)(0).Text
     End Function
 
     ''' <summary>
@@ -56,10 +60,12 @@ Public Class TransferTests
     Public Sub UploadSendsTheFileInXmodem1KBlocks()
         Ui.Run(Sub()
                    Dim Data() As Byte = RandomBytes(3000, 1)
-                   Dim ModeLabel As String = Nothing
+                   Dim XM As XModem = Nothing
                    Dim Peer As BoardPeer = Nothing
-                   Assert.Equal(XModem.eTransferResult.Done, Upload(Data, XModem.eXModemMode.CRC1K, "C"c, ModeLabel, Peer))
-                   Assert.Equal("1K - CRC", ModeLabel)
+                   Assert.Equal(XModem.eTransferResult.Done, Upload(Data, XModem.eXModemMode.CRC1K, "C"c, XM, Peer))
+                   Assert.Equal("1K - CRC", LabelText(XM, "LblMode"))
+                   Assert.Equal("2.92 KB (3,000 bytes)", LabelText(XM, "LblFilesize"))
+                   Assert.Equal("Transfer completed!", XM.LblCompleted.Text)
                    Assert.Equal(Data.Concat(New Byte(71) {}), Peer.Images(0))
                End Sub)
     End Sub
@@ -68,16 +74,16 @@ Public Class TransferTests
     Public Sub TheSenderTakesCrcOrChecksumAsTheReceiverAsks()
         Ui.Run(Sub()
                    Dim Data() As Byte = RandomBytes(200, 1)
-                   Dim ModeLabel As String = Nothing
+                   Dim XM As XModem = Nothing
                    Dim Peer As BoardPeer = Nothing
                    ' NAK asks for checksum: 128-byte packets with one check byte.
-                   Assert.Equal(XModem.eTransferResult.Done, Upload(Data, XModem.eXModemMode.CRC, BoardPeer.NAK, ModeLabel, Peer))
-                   Assert.Equal("Checksum", ModeLabel)
+                   Assert.Equal(XModem.eTransferResult.Done, Upload(Data, XModem.eXModemMode.CRC, BoardPeer.NAK, XM, Peer))
+                   Assert.Equal("Checksum", LabelText(XM, "LblMode"))
                    Assert.Equal(Data.Concat(New Byte(55) {}), Peer.Images(0))
 
                    ' C asks for CRC, and 1K blocks stay 1K.
-                   Assert.Equal(XModem.eTransferResult.Done, Upload(Data, XModem.eXModemMode.Checksum1K, "C"c, ModeLabel, Peer))
-                   Assert.Equal("1K - CRC", ModeLabel)
+                   Assert.Equal(XModem.eTransferResult.Done, Upload(Data, XModem.eXModemMode.Checksum1K, "C"c, XM, Peer))
+                   Assert.Equal("1K - CRC", LabelText(XM, "LblMode"))
                    Assert.Equal(1024, Peer.Images(0).Length)
                End Sub)
     End Sub
