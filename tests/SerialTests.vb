@@ -8,13 +8,16 @@ Public Class SerialTests
     Private Const ESC As String = ChrW(27)
 
     ''' <summary>
-    ''' Opens the drop-down as a user does and picks the pair's port.
+    ''' Opens the drop-down as a user does; gives the item of the named port.
     ''' </summary>
-    Private Shared Sub PickPort(ByVal T As Terminal, ByVal Name As String)
+    Private Shared Function PortItem(ByVal T As Terminal, ByVal Name As String) As ToolStripItem
         T.TSDDBComPorts.ShowDropDown()
-        Dim Item As ToolStripItem = T.TSDDBComPorts.DropDownItems.Cast(Of ToolStripItem).First(Function(I) I.Text = Name)
+        PortItem = T.TSDDBComPorts.DropDownItems.Cast(Of ToolStripItem).First(Function(I) I.Text = Name)
         T.TSDDBComPorts.HideDropDown()
-        Item.PerformClick()
+    End Function
+
+    Private Shared Sub PickPort(ByVal T As Terminal, ByVal Name As String)
+        PortItem(T, Name).PerformClick()
     End Sub
 
     <Fact>
@@ -40,9 +43,7 @@ Public Class SerialTests
         Ui.Run(Sub()
                    Dim T As Terminal = Ui.StartTerminal()
                    Using Pty As New PtyPair
-                       T.TSDDBComPorts.ShowDropDown()
-                       Dim Item As ToolStripItem = T.TSDDBComPorts.DropDownItems.Cast(Of ToolStripItem).First(Function(I) I.Text = Pty.PortName)
-                       T.TSDDBComPorts.HideDropDown()
+                       Dim Item As ToolStripItem = PortItem(T, Pty.PortName)
                        Pty.Unplug()
                        Item.PerformClick()
                    End Using
