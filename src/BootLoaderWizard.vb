@@ -88,7 +88,8 @@ Public Class BootLoaderWizard
 
     ''' <summary>
     ''' A first byte of &amp;HFF means a .bin image; any other first byte means a bitstream. An
-    ''' empty file reads no byte, so it keeps &amp;HFF and counts as .bin.
+    ''' empty file reads no byte, so it keeps &amp;HFF and counts as .bin; so does a file that
+    ''' cannot be opened, whose upload then fails.
     ''' </summary>
     Private Function iCheckIfBitStream(ByVal FileName As String) As Boolean
 
@@ -96,9 +97,12 @@ Public Class BootLoaderWizard
         ReDim BA(0)
         BA(0) = &HFF
 
-        Using FSIn As New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.None)
-            FSIn.Read(BA, 0, BA.Length) ' Read the first byte to determine if is bin or bit stream
-        End Using
+        Try
+            Using FSIn As New FileStream(FileName, FileMode.Open, FileAccess.Read, FileShare.None)
+                FSIn.Read(BA, 0, BA.Length) ' Read the first byte to determine if is bin or bit stream
+            End Using
+        Catch
+        End Try
 
         If BA(0) = &HFF Then
             Return False
@@ -374,6 +378,7 @@ Public Class BootLoaderWizard
         TB.Enabled = B
 
         BS = CType(GB1.Controls("BtnSlot" & CStr(Index)), Button)
+        BS.Enabled = B
 
     End Sub
 

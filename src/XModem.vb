@@ -154,8 +154,8 @@ Public Class XModem
         RetryTimer.Interval = 3000
         RetryTimer.Enabled = True
 
-        'Set the data to expect/allow to receive
-        RXAllowedChars = ""
+        'Set the data to expect/allow to receive (the bytes a packet or the end of the transfer can start with)
+        RXAllowedChars = Chr(SOH) & Chr(STX) & Chr(TXEND) & Chr(CAN)
 
         'Clear reception buffer
         XModemPkt.Clear()
@@ -225,6 +225,7 @@ Public Class XModem
             End If
 
             MsgBox("Cannot open """ & FileName & """", MsgBoxStyle.Critical)
+            RaiseEvent TransferCompleted(Me, eTransferResult.Failed)
             Me.Close()
             Exit Sub
         End If
@@ -345,8 +346,12 @@ Public Class XModem
                     'NOTE: when b=ACK then the RetryTimer is disabled and re-enabled inside iTransmitPacket, 
                     'effectively re-arming the timer for the next packet
                     iTransmitPacket()
+                ElseIf b = NAK Then
+                    'The remote device has received a corrupted packet, so send it again
+                    RetryCount += 1
+                    iTransmitPacket()
                 Else
-                    'Transmission has completed due to reaching the end of file or due to a response other than ACK by the remote device 
+                    'Transmission has completed due to reaching the end of file or due to a response other than ACK or NAK by the remote device 
                     'send TXEND and end here (no packet retransmits or timeout timer needs to be implemented at this point)
                     RaiseEvent SendData(Me, Chr(TXEND))
 
@@ -392,7 +397,7 @@ Public Class XModem
                 'Remove any invalid start byte
                 While XModemPkt.Length > 0
                     Dim ind As Integer = InStr(RXAllowedChars, XModemPkt.Chars(0))
-                    If ind <> -1 Then Exit While
+                    If ind > 0 Then Exit While
                     XModemPkt = XModemPkt.Remove(0, 1)
                 End While
                 If XModemPkt.Length = 0 Then Exit Sub 'Nothing valid received yet
@@ -614,9 +619,9 @@ Public Class XModem
         PB.Maximum = 1
         PB.Value = 1
 
-        'Close this form automatically, if set
+        'Close this form automatically, if set, once the calling method has advanced the state machine
         If AutoClose Then
-            Me.Close()
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         Else
             BtnOK.Visible = True
         End If
@@ -628,13 +633,7 @@ Public Class XModem
 
         'Enumerate the bytes in the arrays and save to a new string
         Dim res As Boolean = False
-        Dim DataCount As Integer = RXDataQueue.Count
-        Select Case CurrentMode
-            Case eXModemMode.Checksum, eXModemMode.CRC
-                DataCount *= 128
-            Case eXModemMode.Checksum1K, eXModemMode.CRC1K
-                DataCount *= 1024
-        End Select
+        Dim DataCount As Integer = CInt(FileOffset) 'bytes received, whatever the size of each packet
         Dim bData(DataCount - 1) As Byte
         FileOffset = 0
         For Each Data As String In RXDataQueue
@@ -866,7 +865,8 @@ Public Class XModem
         'Receive and verify a xmodem prepared packet
         'Return true if reception was successful
 
-        'Check packet number
+        'Check packet number (the previous packet, sent again because our ACK got lost, is acknowledged and discarded)
+        If Asc(Pkt.Substring(1, 1)) = ((CurrentPktNo - 1) And &HFF) And Asc(Pkt.Substring(2, 1)) = 255 - ((CurrentPktNo - 1) And &HFF) Then Return True
         If Asc(Pkt.Substring(1, 1)) <> CurrentPktNo Then Return False
         If Asc(Pkt.Substring(2, 1)) <> 255 - CurrentPktNo Then Return False
 

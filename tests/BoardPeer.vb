@@ -10,6 +10,7 @@ Friend Class BoardPeer
     Public Const ACK As Char = ChrW(6)
     Public Const NAK As Char = ChrW(&H15)
     Public Const EOT As Char = ChrW(4)
+    Public Const CAN As Char = ChrW(&H18)
 
     Public Reply As Action(Of String)
     Public ReadOnly Received As New Text.StringBuilder 'all that came from the program
@@ -17,7 +18,8 @@ Friend Class BoardPeer
     Public ReadOnly Images As New Dictionary(Of Integer, Byte()) 'uploads, by slot (0 outside the bootloader)
     Public ReadOnly Answers As New List(Of Char) 'the program's ACK or NAK to each download packet
     Public StartChar As Char = "C"c 'how an upload is asked for: "C" for CRC, NAK for checksum
-    Public RefuseBlocks As Boolean 'answer every upload block with NAK
+    Public RefuseBlocks As Boolean 'answer an upload block with CAN, cancelling the upload
+    Public NakBlocks As Integer 'answer this many upload blocks with NAK, as if they came corrupted
     Public ReadOnly ToSend As New Queue(Of String) 'download packets, one sent per answer, then EOT
 
     Private ReadOnly Outbox As New Queue(Of String)
@@ -85,7 +87,12 @@ Friend Class BoardPeer
                     Pending.Remove(0, Block.Length)
                     FirstBlockSeen = True
                     Dim Payload() As Byte = Block.Substring(3, Size).Select(Function(C) CByte(Asc(C))).ToArray
-                    If Not RefuseBlocks And Block = Packet(Asc(Block(1)), Payload, CheckLen = 2, Size) Then
+                    If RefuseBlocks Then
+                        Outbox.Enqueue(CAN)
+                    ElseIf NakBlocks > 0 Then
+                        NakBlocks -= 1
+                        Outbox.Enqueue(NAK)
+                    ElseIf Block = Packet(Asc(Block(1)), Payload, CheckLen = 2, Size) Then
                         Image.AddRange(Payload)
                         Outbox.Enqueue(ACK)
                     Else

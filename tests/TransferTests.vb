@@ -12,16 +12,16 @@ Public Class TransferTests
     End Function
 
     ''' <summary>
-    ''' Uploads Data in Mode to a peer that asks with StartChar; gives the result, the XModem
-    ''' window and the peer.
+    ''' Uploads Data in Mode to a peer that asks with StartChar and NAKs the first NakBlocks
+    ''' blocks; gives the result, the XModem window and the peer.
     ''' </summary>
     Private Shared Function Upload(ByVal Data() As Byte, ByVal Mode As XModem.eXModemMode, ByVal StartChar As Char,
-                                   ByRef Window As XModem, ByRef Peer As BoardPeer) As XModem.eTransferResult
+                                   ByRef Window As XModem, ByRef Peer As BoardPeer, Optional ByVal NakBlocks As Integer = 0) As XModem.eTransferResult
         Dim Result As XModem.eTransferResult = CType(-1, XModem.eTransferResult)
         Dim FileName As String = IO.Path.GetTempFileName
         IO.File.WriteAllBytes(FileName, Data)
         Dim XM As New XModem
-        Dim P As New BoardPeer With {.StartChar = StartChar, .Reply = Sub(D) XM.ReceiveData(D)}
+        Dim P As New BoardPeer With {.StartChar = StartChar, .NakBlocks = NakBlocks, .Reply = Sub(D) XM.ReceiveData(D)}
         AddHandler XM.SendData, Sub(ByRef S As XModem, ByRef D As String) P.Take(D)
         AddHandler XM.TransferCompleted, Sub(ByRef S As XModem, R As XModem.eTransferResult) Result = R
         P.ExpectUpload()
@@ -39,12 +39,14 @@ Public Class TransferTests
     End Function
 
     ''' <summary>
-    ''' Downloads in Mode from a peer that sends Packets; gives the result and the saved bytes.
+    ''' Downloads in Mode from a peer that sends Packets, into a window that closes itself when
+    ''' AutoClose is set; gives the result and the saved bytes.
     ''' </summary>
-    Private Shared Function Download(ByVal Mode As XModem.eXModemMode, ByVal Peer As BoardPeer, ByRef Saved() As Byte) As XModem.eTransferResult
+    Private Shared Function Download(ByVal Mode As XModem.eXModemMode, ByVal Peer As BoardPeer, ByRef Saved() As Byte,
+                                     Optional ByVal AutoClose As Boolean = False) As XModem.eTransferResult
         Dim Result As XModem.eTransferResult = CType(-1, XModem.eTransferResult)
         Dim FileName As String = IO.Path.GetTempFileName
-        Dim XM As New XModem
+        Dim XM As New XModem With {.AutoClose = AutoClose}
         Peer.Reply = Sub(D) XM.ReceiveData(D)
         AddHandler XM.SendData, Sub(ByRef S As XModem, ByRef D As String) Peer.Take(D)
         AddHandler XM.TransferCompleted, Sub(ByRef S As XModem, R As XModem.eTransferResult) Result = R
@@ -62,10 +64,12 @@ Public Class TransferTests
                    Dim Data() As Byte = RandomBytes(3000, 1)
                    Dim XM As XModem = Nothing
                    Dim Peer As BoardPeer = Nothing
-                   Assert.Equal(XModem.eTransferResult.Done, Upload(Data, XModem.eXModemMode.CRC1K, "C"c, XM, Peer))
+                   ' The first block comes corrupted to the board, which NAKs it, and is sent again.
+                   Assert.Equal(XModem.eTransferResult.Done, Upload(Data, XModem.eXModemMode.CRC1K, "C"c, XM, Peer, 1))
                    Assert.Equal("1K - CRC", LabelText(XM, "LblMode"))
                    Assert.Equal("2.92 KB (3,000 bytes)", LabelText(XM, "LblFilesize"))
                    Assert.Equal("Transfer completed!", XM.LblCompleted.Text)
+                   Assert.EndsWith("1 retransmissions)", LabelText(XM, "LblTransferred"))
                    Assert.Equal(Data.Concat(New Byte(71) {}), Peer.Images(0))
                End Sub)
     End Sub
@@ -98,6 +102,23 @@ Public Class TransferTests
                    Dim Saved() As Byte = Nothing
                    Assert.Equal(XModem.eTransferResult.FileSaved, Download(XModem.eXModemMode.CRC, Peer, Saved))
                    Assert.Equal("C", Peer.Received.ToString(0, 1))
+                   Assert.Equal(Data.Concat(Enumerable.Repeat(CByte(&H1A), 56)), Saved)
+
+                   ' Line noise before the first packet is skipped, and the first packet, sent again
+                   ' because the board missed our ACK, is acknowledged and not saved twice.
+                   Peer = New BoardPeer
+                   Peer.ToSend.Enqueue(vbCrLf & BoardPeer.Packet(1, Data.Take(128).ToArray, True))
+                   Peer.ToSend.Enqueue(BoardPeer.Packet(1, Data.Take(128).ToArray, True))
+                   Peer.ToSend.Enqueue(BoardPeer.Packet(2, Data.Skip(128).ToArray, True))
+                   Assert.Equal(XModem.eTransferResult.FileSaved, Download(XModem.eXModemMode.CRC, Peer, Saved))
+                   Assert.Equal({BoardPeer.ACK, BoardPeer.ACK, BoardPeer.ACK}, Peer.Answers)
+                   Assert.Equal(Data.Concat(Enumerable.Repeat(CByte(&H1A), 56)), Saved)
+
+                   ' A window that closes itself still saves the file, without asking to cancel.
+                   Peer = New BoardPeer
+                   Peer.ToSend.Enqueue(BoardPeer.Packet(1, Data.Take(128).ToArray, True))
+                   Peer.ToSend.Enqueue(BoardPeer.Packet(2, Data.Skip(128).ToArray, True))
+                   Assert.Equal(XModem.eTransferResult.FileSaved, Download(XModem.eXModemMode.CRC, Peer, Saved, True))
                    Assert.Equal(Data.Concat(Enumerable.Repeat(CByte(&H1A), 56)), Saved)
                End Sub)
     End Sub
@@ -192,7 +213,19 @@ Public Class TransferTests
                    Assert.Equal("Failed", Result)
                    ' The slots after the failed one are skipped.
                    Assert.DoesNotContain("EraseBitstream 741852,2", Peer.Commands)
+
+                   ' A checked slot whose file is gone: the upload window tells so in a message box,
+                   ' and the wizard fails.
                    IO.File.Delete(BinFile)
+                   Dim Told As Boolean = False
+                   Ui.WhenTrue(Function() Application.OpenForms.Cast(Of Form).Any(Function(F) F.GetType.Name = "MessageBoxForm"),
+                               Sub()
+                                   Told = True
+                                   Application.OpenForms.Cast(Of Form).First(Function(F) F.GetType.Name = "MessageBoxForm").Close()
+                               End Sub)
+                   RunWizard(New BoardPeer, New Dictionary(Of Integer, String) From {{1, BinFile}}, Result)
+                   Assert.Equal("Failed", Result)
+                   Assert.True(Told)
                End Sub)
     End Sub
 
