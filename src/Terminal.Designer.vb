@@ -44,7 +44,7 @@ Partial Class Terminal
         Me.MIFPGABootloader = New System.Windows.Forms.ToolStripMenuItem()
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.LblFontSize = New System.Windows.Forms.Label()
-        Me.TmtFontLabel = New System.Windows.Forms.Timer(Me.components)
+        Me.TmrFontLabel = New System.Windows.Forms.Timer(Me.components)
         Me.LblTopLeft = New System.Windows.Forms.Label()
         Me.SS = New System.Windows.Forms.StatusStrip()
         Me.TSDDBComPorts = New System.Windows.Forms.ToolStripDropDownButton()
@@ -206,9 +206,9 @@ Partial Class Terminal
         Me.LblFontSize.UseCompatibleTextRendering = True
         Me.LblFontSize.Visible = False
         '
-        'TmtFontLabel
+        'TmrFontLabel
         '
-        Me.TmtFontLabel.Interval = 1000
+        Me.TmrFontLabel.Interval = 1000
         '
         'LblTopLeft
         '
@@ -366,7 +366,7 @@ Partial Class Terminal
     Friend WithEvents MIPaste As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MICopy As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LblFontSize As System.Windows.Forms.Label
-    Friend WithEvents TmtFontLabel As System.Windows.Forms.Timer
+    Friend WithEvents TmrFontLabel As System.Windows.Forms.Timer
     Friend WithEvents MIXModem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MIXModem1K As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator

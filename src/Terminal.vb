@@ -42,10 +42,10 @@ Public Class Terminal
     End Structure
 
     Private Sub Terminal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim repo1 As Integer
-        Dim repo2 As String
-        Dim chg As String
-        Dim repigc As Integer
+        Dim SavedBaudRate As Integer
+        Dim SavedSetting As String
+        Dim Txt As String
+        Dim Num As Integer
 
         'Enabled the Splash Screen Timer
         TmrSplash.Enabled = True
@@ -53,16 +53,16 @@ Public Class Terminal
         TmrMonoRx.Enabled = Type.GetType("Mono.Runtime") IsNot Nothing
 
         ' Debug command handling
-        repigc = InStr(Command, "/debug=")
-        ' InStr is 1-based and Substring 0-based, so Substring(repigc + 6) skips the seven
+        Num = InStr(Command, "/debug=")
+        ' InStr is 1-based and Substring 0-based, so Substring(Num + 6) skips the seven
         ' characters of "/debug=". Example: "/debug=115200,a.a90" gives GoBaudRate 115200 and file
         ' name "a.a90". Without a comma nothing is set and the debug buttons stay hidden.
-        If repigc > 0 Then
-            chg = Command.Substring(repigc + 6)
-            Dim cpp As String() = chg.Split(CChar(","))
-            If cpp.Length >= 2 Then
-                Int32.TryParse(cpp(0), GoBaudRate)
-                a90FileName = cpp(1)
+        If Num > 0 Then
+            Txt = Command.Substring(Num + 6)
+            Dim DebugArgs As String() = Txt.Split(CChar(","))
+            If DebugArgs.Length >= 2 Then
+                Int32.TryParse(DebugArgs(0), GoBaudRate)
+                a90FileName = DebugArgs(1)
                 TSDDBDebug.Visible = True
                 TSDDBReset.Visible = True
 
@@ -70,19 +70,19 @@ Public Class Terminal
         End If
 
         ' We keep this stuff to read Old saved settings
-        chg = GetSetting(AppName, RegKeyName, "TerminalFontSize", "9")
-        ' A non-numeric saved size leaves repigc at 0, and that is what gets assigned.
-        Int32.TryParse(chg, repigc)
-        AT.FontSize = repigc
+        Txt = GetSetting(AppName, RegKeyName, "TerminalFontSize", "9")
+        ' A non-numeric saved size leaves Num at 0, and that is what gets assigned.
+        Int32.TryParse(Txt, Num)
+        AT.FontSize = Num
 
         AT.FlashTimerActive = True
         AddHandler AT.FontSizeChanged, AddressOf AT_FontSizeChanged
         AddHandler AT.BufferSizeChanged, AddressOf AT_BufferSizeChanged
 
         ' Setting Speed READ at startup as saved previously
-        repo2 = GetSetting(AppName, RegKeyName, "BaudRate", "115200")
-        If Not Int32.TryParse(repo2, repo1) Then
-            repo1 = 115200
+        SavedSetting = GetSetting(AppName, RegKeyName, "BaudRate", "115200")
+        If Not Int32.TryParse(SavedSetting, SavedBaudRate) Then
+            SavedBaudRate = 115200
         End If
 
         'Setting Baud Speed List for fast acces to Baud Rate
@@ -91,7 +91,7 @@ Public Class Terminal
         Next EvaluatedBrate
 
         ' A saved rate that is not in BaudRateList falls back to the first entry, 1200 bps.
-        If Not iSetTSDDB(TSDDBPBaudRates, repo1.ToString & " bps") Then
+        If Not iSetTSDDB(TSDDBPBaudRates, SavedBaudRate.ToString & " bps") Then
             TSDDBPBaudRates.Text = TSDDBPBaudRates.DropDownItems(0).Text
         End If
         ' SP's rate is taken from the button text, so the two agree.
@@ -100,22 +100,22 @@ Public Class Terminal
         RebuildSerialPortListTSDDB(TSDDBComPorts)
 
         ' Setting COMPORT at startup as saved previously
-        repo2 = GetSetting(AppName, RegKeyName, "ComPort", "")
+        SavedSetting = GetSetting(AppName, RegKeyName, "ComPort", "")
         ' The saved port is opened only if it is present now. A missing one leaves no port open.
-        If Not iSetTSDDB(TSDDBComPorts, repo2) Then
+        If Not iSetTSDDB(TSDDBComPorts, SavedSetting) Then
             TSDDBComPorts.Text = cNoSerialPort
         Else
-            iClickComPort_Click(repo2)
+            iClickComPort_Click(SavedSetting)
         End If
         MIHexDump.Visible = True
         AT.ShowChars0To31 = True
     End Sub
 
-    Private Sub DecreaseFontSizeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIDecreaseFontSize.Click
+    Private Sub MIDecreaseFontSize_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIDecreaseFontSize.Click
         AT.FontSize -= 1
     End Sub
 
-    Private Sub IncreaseFontSizeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIIncreaseFontSize.Click
+    Private Sub MIIncreaseFontSize_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MIIncreaseFontSize.Click
         AT.FontSize += 1
     End Sub
 
@@ -160,12 +160,12 @@ Public Class Terminal
         LblFontSize.Location = New Point( _
             (ClientSize.Width - LblFontSize.Width) \ 2, _
             (ClientSize.Height - LblFontSize.Height) \ 2)
-        TmtFontLabel.Enabled = True
+        TmrFontLabel.Enabled = True
     End Sub
 
-    Private Sub TmtFontLabel_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TmtFontLabel.Tick
+    Private Sub TmrFontLabel_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TmrFontLabel.Tick
         LblFontSize.Visible = False
-        TmtFontLabel.Enabled = False
+        TmrFontLabel.Enabled = False
     End Sub
 
     Private Sub AT_SelectionChanged(ByVal Sender As AnsiTerminal, ByVal IsSomethingSelected As Boolean) Handles AT.SelectionChanged
@@ -444,7 +444,7 @@ Public Class Terminal
         TSSLRx.ForeColor = SystemColors.ControlText
     End Sub
 
-    Private Sub TSDDBComPorts_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSDDBComPorts.DropDownOpening
+    Private Sub TSDDBComPorts_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSDDBComPorts.DropDownOpening
         ' Rebuilt on each opening so ports plugged in since the last opening appear.
         RebuildSerialPortListTSDDB(TSDDBComPorts)
         iCheckTSDDB(TSDDBComPorts)
