@@ -59,7 +59,7 @@ Public Class Terminal
         ' name "a.a90". Without a comma nothing is set and the debug buttons stay hidden.
         If Num > 0 Then
             Txt = Command.Substring(Num + 6)
-            Dim DebugArgs As String() = Txt.Split(CChar(","))
+            Dim DebugArgs As String() = Txt.Split(","c)
             If DebugArgs.Length >= 2 Then
                 Int32.TryParse(DebugArgs(0), GoBaudRate)
                 a90FileName = DebugArgs(1)
@@ -295,13 +295,11 @@ Public Class Terminal
             RetWidth = InSize.Width - 2 * LblTopLeft.Left - RetOutsize
             RetHeight = InSize.Height - LblTopLeft.Top - VertOutSize - LblTopLeft.Left - outsize
         End If
-        Dim returnsize As New Size(RetWidth, RetHeight)
-        iATSizeToFormSize = returnsize
+        Return New Size(RetWidth, RetHeight)
     End Function
 
     Private Sub AT_TerminalWindowResized(ByVal Sender As AnsiTerminal) Handles AT.TerminalWindowResized
         Dim NewFormSize As Size
-        Dim HeightOfStatusStrip As Integer
         ' The flag marks a size change that comes from the terminal. While it is set, the form's
         ' resize code does not resize the terminal back.
         If Not CambioDaBasic Then
@@ -312,8 +310,6 @@ Public Class Terminal
             Me.Size = NewFormSize
             CambioDaBasic = False
         End If
-        HeightOfStatusStrip = SS.Height
-
         ' LblTopLeft is a hidden marker whose position is the top-left of the usable area under
         ' the menu.
         AT.Left = LblTopLeft.Left
@@ -546,7 +542,7 @@ Public Class Terminal
         charr = SP.Read(newdataarray, 0, DataCounter)
 
         DataOut = New System.Text.StringBuilder(charr)
-        For i As Integer = 0 To charr - 1 Step 1
+        For i As Integer = 0 To charr - 1
             DataOut.Append(Chr(newdataarray(i)))
         Next i
 
