@@ -136,7 +136,7 @@ Public Class XModem
         TmrElapsed.Enabled = True
 
         'Init transferred label
-        iupdateTransferred()
+        iUpdateTransferred()
 
         'Hide/show/disable buttons
         BtnCancel.Visible = True
@@ -256,7 +256,7 @@ Public Class XModem
         TmrElapsed.Enabled = True
 
         'Init transferred label
-        iupdateTransferred()
+        iUpdateTransferred()
 
         'Set timeout 
         RetryTimer.Interval = 5000
@@ -486,7 +486,7 @@ Public Class XModem
         End Select
 
         'Update labels
-        iupdateTransferred()
+        iUpdateTransferred()
     End Sub
 #End Region
 
@@ -694,7 +694,7 @@ Public Class XModem
         CurrentState = eState.Idle
     End Sub
 
-    Private Sub iupdateTransferred()
+    Private Sub iUpdateTransferred()
         'Update transferred label
 
         'No transmission in progress?
@@ -861,7 +861,7 @@ Public Class XModem
         RetryTimer.Enabled = True 'rearm after sending
     End Sub
 
-    Private Function iReceivePacket(ByVal Pkt As String, ByVal PktBktes As Integer) As Boolean
+    Private Function iReceivePacket(ByVal Pkt As String, ByVal PktBytes As Integer) As Boolean
         'Receive and verify a xmodem prepared packet
         'Return true if reception was successful
 
@@ -876,25 +876,25 @@ Public Class XModem
             Case eXModemMode.Checksum, eXModemMode.Checksum1K
                 'Compare Checksum (LSB only)
                 Dim Checksum As Integer = 0
-                For n As Integer = 3 To PktBktes + 2 'bytes 1 and 2 are pkt# and ~Pkt# and have already been checked
+                For n As Integer = 3 To PktBytes + 2 'bytes 1 and 2 are pkt# and ~Pkt# and have already been checked
                     Checksum += Asc(Pkt.Substring(n, 1))
                 Next
-                If (Checksum And &HFF) <> Asc(Pkt.Substring(PktBktes + 3)) Then Return False
+                If (Checksum And &HFF) <> Asc(Pkt.Substring(PktBytes + 3)) Then Return False
 
             Case eXModemMode.CRC, eXModemMode.CRC1K
                 'Compare CRC
                 Dim Crc As Integer = 0
-                For n As Integer = 3 To PktBktes + 2 'bytes 1 and 2 are pkt# and ~Pkt# and have already been checked
+                For n As Integer = 3 To PktBytes + 2 'bytes 1 and 2 are pkt# and ~Pkt# and have already been checked
                     Crc = DoCCITTCrc(CUShort(Crc), CByte(Asc(Pkt.Substring(n, 1))))
                 Next
-                If (Crc \ 256 <> Asc(Pkt.Substring(PktBktes + 3))) Or ((Crc And &HFF) <> Asc(Pkt.Substring(PktBktes + 4))) Then Return False
+                If (Crc \ 256 <> Asc(Pkt.Substring(PktBytes + 3))) Or ((Crc And &HFF) <> Asc(Pkt.Substring(PktBytes + 4))) Then Return False
         End Select
 
         'Bytes have been received and validated successfully
-        RXDataQueue.Enqueue(Pkt.Substring(3, PktBktes))
+        RXDataQueue.Enqueue(Pkt.Substring(3, PktBytes))
         CurrentPktNo = (CurrentPktNo + 1) And &HFF
 
-        FileOffset += PktBktes
+        FileOffset += PktBytes
         Return True
     End Function
 
