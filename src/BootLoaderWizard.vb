@@ -9,9 +9,9 @@ Imports System.IO
 ''' </summary>
 Public Class BootLoaderWizard
 
-#Region "Properties" 'Level = 8 
+#Region "Properties"
 
-#Region "Private" 'level=9
+#Region "Private"
 
     Private Enum eOperation
 
@@ -33,9 +33,9 @@ Public Class BootLoaderWizard
 
     End Enum
 
-    Private gCurrentStep As eSteps 'Level=10
-    Private gOperation As eOperation 'Level=10
-    Private BitStreamIndex As Integer 'Level=10
+    Private gCurrentStep As eSteps
+    Private gOperation As eOperation
+    Private BitStreamIndex As Integer
     Private FileNameToUpload As String
 
 #End Region
@@ -123,7 +123,7 @@ Public Class BootLoaderWizard
     ''' Donne le control à la boète de dialogue pour "reconnaitre" ses propres commandes
     ''' </summary>
     ''' <param name="Data">La chaîne de caractères recue</param>
-    ''' <returns>True = La commande n'est pas reconnue(c'est a vous de la traiter) - False = La commande écrite par l'utilisateur et utilisée par la boîte de dialogue</returns>
+    ''' <returns>True = La commande écrite par l'utilisateur et utilisée par la boîte de dialogue - False = La commande n'est pas reconnue(c'est a vous de la traiter)</returns>
     ''' <remarks></remarks>
     Public Function ReceiveData(ByRef Data As String) As Boolean
 
@@ -309,18 +309,18 @@ Public Class BootLoaderWizard
         For n As Integer = 1 To 15
 
             CKB = CType(GB1.Controls("CKFPGASlot" & CStr(n)), CheckBox)
-            S = GetSetting("QuabetraNet", "Terminale", "UploadToSlot" & CStr(n), "0")
+            S = GetSetting(Terminal.AppName, Terminal.RegKeyName, "UploadToSlot" & CStr(n), "0")
             SetCheckBoxFromString(CKB, S)
             ' Called directly so the text boxes start enabled to match the loaded state. The
             ' handler is attached afterwards, so loading does not raise it.
             CKFPGASlot_CheckedChanged(CKB, Nothing)
             AddHandler CKB.CheckedChanged, AddressOf CKFPGASlot_CheckedChanged
 
-            S = GetSetting("QuabetraNet", "Terminale", "ImageName" & CStr(n), "")
+            S = GetSetting(Terminal.AppName, Terminal.RegKeyName, "ImageName" & CStr(n), "")
             TB = CType(GB1.Controls("TxtImageName" & CStr(n)), TextBox)
             TB.Text = S
 
-            S = GetSetting("QuabetraNet", "Terminale", "FileName" & CStr(n), "")
+            S = GetSetting(Terminal.AppName, Terminal.RegKeyName, "FileName" & CStr(n), "")
             TB = CType(GB1.Controls("TxtFPGAFilename" & CStr(n)), TextBox)
             TB.Text = S
 
@@ -329,7 +329,7 @@ Public Class BootLoaderWizard
 
         Next
 
-        S = GetSetting("QuabetraNet", "Terminale", "StopInBootloader", "0")
+        S = GetSetting(Terminal.AppName, Terminal.RegKeyName, "StopInBootloader", "0")
         SetCheckBoxFromString(CKStopInBootloader, S)
 
         gCurrentStep = eSteps.OpChoice
@@ -410,14 +410,14 @@ Public Class BootLoaderWizard
                     CKBS = CType(GB1.Controls("CKFPGASlot" & CStr(n)), CheckBox)
                     ' Choices are saved before the reset wait, so they persist even if the wizard
                     ' is cancelled later.
-                    SaveSetting("QuabetraNet", "Terminale", "UploadToSlot" & CStr(n), CStr(IIf(CKBS.Checked = True, "1", "0")))
+                    SaveSetting(Terminal.AppName, Terminal.RegKeyName, "UploadToSlot" & CStr(n), CStr(IIf(CKBS.Checked = True, "1", "0")))
                     TB = CType(GB1.Controls("TxtImageName" & CStr(n)), TextBox)
-                    SaveSetting("QuabetraNet", "Terminale", "ImageName" & CStr(n), TB.Text)
+                    SaveSetting(Terminal.AppName, Terminal.RegKeyName, "ImageName" & CStr(n), TB.Text)
                     TB = CType(GB1.Controls("TxtFPGAFilename" & CStr(n)), TextBox)
-                    SaveSetting("QuabetraNet", "Terminale", "FileName" & CStr(n), TB.Text)
+                    SaveSetting(Terminal.AppName, Terminal.RegKeyName, "FileName" & CStr(n), TB.Text)
                 Next
 
-                SaveSetting("QuabetraNet", "Terminale", "StopInBootloader", CStr(IIf(CKStopInBootloader.Checked = True, "1", "0")))
+                SaveSetting(Terminal.AppName, Terminal.RegKeyName, "StopInBootloader", CStr(IIf(CKStopInBootloader.Checked = True, "1", "0")))
 
                 gCurrentStep = eSteps.WaitingFPGAReset
                 ' Next stays disabled until iEnd turns it into Close.
